@@ -1,0 +1,112 @@
+Option Strict On
+Option Explicit On
+
+Imports System
+
+Namespace My.Resources
+    
+    '''<summary>
+    '''  A strongly-typed resource class, for looking up localized strings, etc.
+    '''</summary>
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),  _
+     Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
+    Friend Module Resources
+        
+        Private resourceMan As Global.System.Resources.ResourceManager
+        
+        Private resourceCulture As Global.System.Globalization.CultureInfo
+        
+        '''<summary>
+        '''  Returns the cached ResourceManager instance used by this class.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("IECFontDesigner.Resources", GetType(Resources).Assembly)
+                    resourceMan = temp
+                End If
+                Return resourceMan
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Overrides the current thread's CurrentUICulture property for all
+        '''  resource lookups using this strongly typed resource class.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend Property Culture() As Global.System.Globalization.CultureInfo
+            Get
+                Return resourceCulture
+            End Get
+            Set
+                resourceCulture = value
+            End Set
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Bitmap Height.
+        '''</summary>
+        Friend ReadOnly Property BitmapHeight() As String
+            Get
+                Return ResourceManager.GetString("BitmapHeight", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Bitmap is nothing.
+        '''</summary>
+        Friend ReadOnly Property BitmapIsNothing() As String
+            Get
+                Return ResourceManager.GetString("BitmapIsNothing", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Bitmap Width.
+        '''</summary>
+        Friend ReadOnly Property BitmapWidth() As String
+            Get
+                Return ResourceManager.GetString("BitmapWidth", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Invalid bitmap dimension. Dimensions must be multiples of cell dimensions..
+        '''</summary>
+        Friend ReadOnly Property ErrorBitmapSize() As String
+            Get
+                Return ResourceManager.GetString("ErrorBitmapSize", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to IEC object is nothing.
+        '''</summary>
+        Friend ReadOnly Property IECIsNothing() As String
+            Get
+                Return ResourceManager.GetString("IECIsNothing", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Invalid cell height: there should be 50 cells or less per column..
+        '''</summary>
+        Friend ReadOnly Property InvalidCellHeight() As String
+            Get
+                Return ResourceManager.GetString("InvalidCellHeight", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Missing XML file.
+        '''</summary>
+        Friend ReadOnly Property MissingXMLFile() As String
+            Get
+                Return ResourceManager.GetString("MissingXMLFile", resourceCulture)
+            End Get
+        End Property
+    End Module
+End Namespace
