@@ -373,8 +373,8 @@ Public Class BitmapParser
                 ' In fixed mode the size is known up front. It is 6 header bytes plus, for
                 ' each character, 2 code bytes, 4 offset bytes when the map is embedded, and
                 ' Height/8 × Width data bytes. Example: 10 characters in 8x16 cells without a
-                ' map give 6 + (2 + 2 × 8) × 10 = 186.
-                sb.AppendFormat("{0}_{1}x{2} : ARRAY[ 0..{3} ] OF USINT :=", _genInfo.FntInfo.Fontname.Replace(" ", ""), .NominalCharWidth, .CellSize.Height, 6.0 + ((2 + offset) + .CellSize.Height / 8.0 * .CellSize.Width) * charCount)
+                ' map give 6 + (2 + 2 × 8) × 10 = 186, so ARRAY[ 0..185 ].
+                sb.AppendFormat("{0}_{1}x{2} : ARRAY[ 0..{3} ] OF USINT :=", _genInfo.FntInfo.Fontname.Replace(" ", ""), .NominalCharWidth, .CellSize.Height, 6.0 + ((2 + offset) + .CellSize.Height / 8.0 * .CellSize.Width) * charCount - 1)
 
             Else
 

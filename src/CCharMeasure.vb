@@ -16,6 +16,19 @@ Public Class CCharMeasure
     Private m_Font As Font
 
     ''' <summary>
+    ''' Measures in pixels on a small bitmap, with one measurable character range for the single
+    ''' character that GetCharSize passes.
+    ''' </summary>
+    Public Sub New(ByVal font As Font)
+        m_Font = font
+        m_g = Graphics.FromImage(New Bitmap(1, 1))
+        m_g.PageUnit = GraphicsUnit.Pixel
+        m_rect = New RectangleF(0, 0, 1000, 1000)
+        m_measuringFmt = New StringFormat()
+        m_measuringFmt.SetMeasurableCharacterRanges(New CharacterRange() {New CharacterRange(0, 1)})
+    End Sub
+
+    ''' <summary>
     ''' GetCharSize method allows measuring font characters and returns the recquired character size
     ''' </summary>
     ''' <param name="c">The character to be measured</param>

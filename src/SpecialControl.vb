@@ -107,6 +107,13 @@ Public Class ScrollablePictureBox
 	Private StartAutoscroll As Point
 
 	Private Sub ScrollablePictureBox_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+		If e.Button <> Windows.Forms.MouseButtons.Left Then
+			Exit Sub
+		End If
+		_dragging = True
+		Start = e.Location
+		' AutoScrollPosition reads back negative but is set positive, so the start is kept positive.
+		StartAutoscroll = New Point(-Me.AutoScrollPosition.X, -Me.AutoScrollPosition.Y)
 	End Sub
 
 	Private Sub ScrollablePictureBox_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles Me.Scroll
