@@ -6,7 +6,8 @@ Public Class BitmapSplitter
 
 	''' <summary>
 	''' Cuts the rendered bitmap into one frame per subset. Each frame draws the source shifted up
-	''' one more cell row, and the frame size clips the rest. Returns Nothing after any size error.
+	''' by the rows of the subsets before it, and the frame size clips the rest. Returns Nothing
+	''' after any size error.
 	''' </summary>
 	Public Shared Function Split(bmp As Bitmap, genInfo As GeneratorInfo) As FrameCollection
 
@@ -41,7 +42,7 @@ Public Class BitmapSplitter
 					g.DrawImageUnscaled(bmp, srcOffset)
 				End Using
 
-				srcOffset.Y -= .CellSize.Height
+				srcOffset.Y -= bitmapSize.Height
 			Next
 			Return frames
 

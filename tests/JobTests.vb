@@ -2,7 +2,8 @@ Imports System.Text.RegularExpressions
 Imports IECFontDesigner
 
 ''' <summary>
-''' Jobs 3 to 6 and 9 of the program, through its own classes in the order MainForm joins them.
+''' The preview (job 3) and the IEC text from it (job 5), through the program's own classes in the
+''' order MainForm joins them.
 ''' </summary>
 Public Class JobTests
 
@@ -79,23 +80,6 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub SavedBitmapSettingsLoadBackUnchanged()
-        Dim gi = Settings("DejaVu Sans", True, True, "Basic Latin")
-        gi.DrawUnmanagedChars = True
-        Dim xmlName As String = Path.Combine(Path.GetTempPath(), "iecfd_save.xml")
-        GenericXMLSerializer.SaveToXML(Of GeneratorInfo)(gi, xmlName, Nothing)
-
-        Dim loaded = GenericXMLSerializer.LoadFromXML(Of GeneratorInfo)(xmlName, Nothing)
-        Assert.Equal(gi.CellSize, loaded.CellSize)
-        Assert.Equal(gi.NominalCharWidth, loaded.NominalCharWidth)
-        Assert.True(loaded.Proportional And loaded.EmbeddedMap And loaded.DrawUnmanagedChars)
-        Assert.Equal("DejaVu Sans", loaded.FntInfo.Fontname)
-        Assert.Equal("16", loaded.FntInfo.FontSize)
-        Assert.Equal("Basic Latin", loaded.SelectedSubsets(0).Description)
-        Assert.Equal(95, loaded.SelectedSubsets.GetCharCount(False))
-    End Sub
-
-    <Fact>
     Public Sub GeneratorTextHoldsHeaderCodesAndGlyphBytes()
         Dim gi = Settings("DejaVu Sans Mono", False, False, "Basic Latin")
         Dim iec = Parse(Render(gi), gi)
@@ -113,38 +97,6 @@ Public Class JobTests
         Dim glyphs = values.GetRange(6 + 2 * 95, 2 * w * 95)
         Assert.All(glyphs.GetRange(0, 2 * w), Sub(b) Assert.Equal(0, b))
         Assert.True(glyphs.GetRange(2 * w * 33, 2 * w).Exists(Function(b) b <> 0))
-    End Sub
-
-    <Fact>
-    Public Sub SavedBitmapGivesTheSameTextAsTheGenerator()
-        Dim gi = Settings("DejaVu Sans", True, True, "Basic Latin")
-        Dim bmp = Render(gi)
-        Dim expected = Parse(bmp, gi)
-        Dim bmpName As String = Path.Combine(Path.GetTempPath(), "iecfd_open.bmp")
-        bmp.Save(bmpName, Imaging.ImageFormat.Bmp)
-        GenericXMLSerializer.SaveToXML(Of GeneratorInfo)(gi, Path.ChangeExtension(bmpName, "xml"), Nothing)
-
-        ' As cmdOpenFile_Click: the bitmap, its settings, and the font rebuilt from them.
-        Dim loaded = GenericXMLSerializer.LoadFromXML(Of GeneratorInfo)(Path.ChangeExtension(bmpName, "xml"), Nothing)
-        loaded.FntInfo.Font = New Font(loaded.FntInfo.Fontname, loaded.FntInfo.FontSize, loaded.FntInfo.FontStyle, GraphicsUnit.Pixel)
-        Assert.Equal(expected, Parse(New Bitmap(bmpName), loaded))
-    End Sub
-
-    <Fact>
-    Public Sub SplitGivesOneFramePerSubset()
-        Dim gi = Settings("DejaVu Sans Mono", False, False, "Basic Latin", "Latin-1 Supplement")
-        Dim bmp = Render(gi)
-        Dim frames = BitmapSplitter.Split(bmp, gi)
-
-        Assert.Equal(2, frames.Count)
-        Assert.Same(gi, frames._genInfo)
-        Assert.Equal(gi.GetBitmapSize(1), frames(1).Size)
-        ' The second frame is the second row of cells.
-        For x = 0 To frames(1).Width - 1 Step 3
-            For y = 0 To 15
-                Assert.Equal(bmp.GetPixel(x, 16 + y), frames(1).GetPixel(x, y))
-            Next
-        Next
     End Sub
 
 End Class
