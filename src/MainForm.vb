@@ -284,8 +284,9 @@ Public Partial Class MainForm
 
   Private Sub GenerateBitmap()
     ' Renders and parses share thr, so starting here aborts any unfinished parse as well as an
-    ' earlier render. Only a thread in state Running is aborted.
-    If thr IsNot Nothing AndAlso thr.ThreadState = ThreadState.Running Then thr.Abort()
+    ' earlier render. A render still waiting for the UI thread to take its bitmap is aborted too,
+    ' or it would clear the callback of the render started here.
+    If thr IsNot Nothing AndAlso thr.IsAlive Then thr.Abort()
 
     ' The previous preview is disposed before the new render starts. The image stays Nothing until
     ' the completion callback sets the new bitmap.

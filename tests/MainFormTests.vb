@@ -124,6 +124,15 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub CheckingASubsetRightAfterChoosingAFontDrawsItsRow()
+        Find(Of ComboBox)("comboFontName").SelectedItem = "DejaVu Sans Mono"
+        CheckSubset("Basic Latin")
+        Dim preview = Find(Of ScrollablePictureBox)("PictureBoxPreview").Image
+        Assert.NotNull(preview)
+        Assert.Equal(New Size(95 * CInt(Find(Of TextBox)("CellW").Text), 16), preview.Size)
+    End Sub
+
+    <Fact>
     Public Sub SaveBitmapWritesTheBitmapAndItsSettings()
         ChooseFont("DejaVu Sans Mono")
         CheckSubset("Basic Latin")
