@@ -17,12 +17,12 @@ Public Class JobTests
         For Each s As UnicodeSubset In fontSubsets
             If Array.IndexOf(subsets, s.Description) >= 0 Then gi.SelectedSubsets.Add(s)
         Next
-        gi.NominalCharWidth = New CCharMeasure(gi.FntInfo.Font).GetCharSize("0"c).Width
+        Dim measure As New CCharMeasure(gi.FntInfo.Font)
+        gi.NominalCharWidth = measure.GetCharSize("0"c).Width
         gi.CellSize = New Size(gi.NominalCharWidth, 16)
         gi.Proportional = proportional
         gi.EmbeddedMap = embeddedMap
         If proportional Then
-            Dim measure As New CCharMeasure(gi.FntInfo.Font)
             For c = 32 To 126
                 gi.CellSize.Width = Math.Max(gi.CellSize.Width, measure.GetCharSize(ChrW(c)).Width)
             Next
