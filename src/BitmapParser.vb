@@ -39,6 +39,7 @@ Public Class BitmapParser
         Dim BLoffset As Point
         Dim sb As StringBuilder
         Dim i, j, k As Integer
+        _outText = Nothing
         Try
 
             With _genInfo
@@ -46,8 +47,8 @@ Public Class BitmapParser
                 'test bitmap con dimensioni nominali
                 'test bitmap
                 If _bmp.Height Mod .CellSize.Height <> 0 Then
-                    ' On a size mismatch nothing is written to _outText. The callback still
-                    ' receives whatever it held before, which is Nothing on the first run.
+                    ' On a size mismatch nothing is written to _outText, and the callback
+                    ' receives Nothing.
                     MsgBox(My.Resources.BitmapHeight, MsgBoxStyle.Critical)
                     Return
                 End If
@@ -121,9 +122,9 @@ Public Class BitmapParser
 
         Catch ex As Threading.ThreadAbortException
         Catch ex As Exception
-            ' Other errors are reported here, and the callback still runs with the previous
-            ' _outText. An abort is caught above without a message, but the runtime rethrows
-            ' it, so no callback follows.
+            ' Other errors are reported here, and the callback still runs, with Nothing. An
+            ' abort is caught above without a message, but the runtime rethrows it, so no
+            ' callback follows.
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
@@ -284,6 +285,8 @@ Public Class BitmapParser
             End If
 
 
+        Catch ex As Threading.ThreadAbortException
+            ' An abort, from a new render or parse, is no error: the runtime rethrows it.
         Catch ex As Exception
             ' End terminates the whole application after the message, for example when a
             ' coordinate lies outside the bitmap.
@@ -486,8 +489,9 @@ Public Class BitmapParser
                         _IECArrayElemCounter += 4
 
                         'ricava la larghezza del carattere
+                        ' Wider glyphs are cut to the cell, as in ParseSubset.
                         If .Proportional Then
-                            currentCharWidth = measure.GetCharSize(ChrW(j)).Width
+                            currentCharWidth = Math.Min(measure.GetCharSize(ChrW(j)).Width, .CellSize.Width)
                         Else
                             currentCharWidth = .NominalCharWidth
                         End If
@@ -517,7 +521,7 @@ Public Class BitmapParser
 
                             'ricava la larghezza del carattere
                             If .Proportional Then
-                                currentCharWidth = measure.GetCharSize(ChrW(k)).Width
+                                currentCharWidth = Math.Min(measure.GetCharSize(ChrW(k)).Width, .CellSize.Width)
                             Else
                                 currentCharWidth = .NominalCharWidth
                             End If

@@ -147,9 +147,9 @@ Public Class FontInfo
                         prRangeIndex += 1
                     Else
                         If glyphSet.ranges(prRangeIndex).high >= temp.LowestCell Then
-                            ' A range starting at or after the block's last cell is left for the
-                            ' next block.
-                            If glyphSet.ranges(prRangeIndex).low >= temp.HighestCell Then
+                            ' A range starting after the block's last cell is left for the next
+                            ' block.
+                            If glyphSet.ranges(prRangeIndex).low > temp.HighestCell Then
                                 Exit While
                             End If
                             ' The range starts inside the block and runs past it. Only the inside

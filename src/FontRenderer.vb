@@ -99,6 +99,7 @@ Partial Public Class FontRenderer
 
 			Next i
 		End Using
+		charbmp.Dispose()
 
 	End Sub
 

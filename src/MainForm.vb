@@ -51,16 +51,19 @@ Public Partial Class MainForm
       If ff.IsStyleAvailable(FontStyle.Regular) Then
         fnt = New Font(ff.Name, Me.Font.Size, FontStyle.Regular)
         comboFontName.Items.Add(fnt.Name)
+        fnt.Dispose()
       ElseIf ff.IsStyleAvailable(FontStyle.Italic) Then
         fnt = New Font(ff.Name, Me.Font.Size, FontStyle.Italic)
         comboFontName.Items.Add(fnt.Name)
+        fnt.Dispose()
       End If
     Next
 
     ' Sorting is turned on after the items are filled, so the stored setting is an index into the
-    ' sorted list. It refers to the same font only while the installed fonts stay the same.
+    ' sorted list. It refers to the same font only while the installed fonts stay the same, and
+    ' an index past the end, after fonts were removed, selects none.
     comboFontName.Sorted = True
-    comboFontName.SelectedIndex = My.Settings.FontName
+    If My.Settings.FontName < comboFontName.Items.Count Then comboFontName.SelectedIndex = My.Settings.FontName
     comboFontName.EndUpdate()
   End Sub
 
@@ -231,9 +234,11 @@ Public Partial Class MainForm
       ' Pixel units make fontSize a height in pixels, not in points.
       fnt = New Font(reference, CType(fontSize.Value, Single), style, GraphicsUnit.Pixel)
 
-      ' genInfo owns the font, so the old one is disposed before it is replaced.
+      ' genInfo owns the font, so the old one is disposed before it is replaced, once a render or
+      ' parse that still uses it has stopped.
       With genInfo.FntInfo
           If Not .Font Is Nothing Then
+              If thr IsNot Nothing AndAlso thr.IsAlive Then thr.Abort() : thr.Join()
               .Font.Dispose()
               .Font = Nothing
           End If
@@ -284,9 +289,10 @@ Public Partial Class MainForm
 
   Private Sub GenerateBitmap()
     ' Renders and parses share thr, so starting here aborts any unfinished parse as well as an
-    ' earlier render. A render still waiting for the UI thread to take its bitmap is aborted too,
-    ' or it would clear the callback of the render started here.
-    If thr IsNot Nothing AndAlso thr.IsAlive Then thr.Abort()
+    ' earlier render, and waits for it to end before the image that a parse reads is disposed. A
+    ' render still waiting for the UI thread to take its bitmap is aborted too, or it would clear
+    ' the callback of the render started here.
+    If thr IsNot Nothing AndAlso thr.IsAlive Then thr.Abort() : thr.Join()
 
     ' The previous preview is disposed before the new render starts. The image stays Nothing until
     ' the completion callback sets the new bitmap.
@@ -334,11 +340,18 @@ Public Partial Class MainForm
   Private Sub cmdOpenFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOpenFile.Click
     Dim filename As String = BrowseImage(txtBitmapFile.Text)
     If filename = "" Then Exit Sub
-    PictureBoxPreview.Image = New Bitmap(filename)
+    ' The previous image is released once no render or parse uses it. A copy of the file is shown,
+    ' so that the file itself is not held open.
+    If thr IsNot Nothing AndAlso thr.IsAlive Then thr.Abort() : thr.Join()
+    If PictureBoxPreview.Image IsNot Nothing Then PictureBoxPreview.Image.Dispose()
+    Using fileBmp As New Bitmap(filename)
+      PictureBoxPreview.Image = New Bitmap(fileBmp)
+    End Using
     Dim xmlName As String = Path.ChangeExtension(filename, "xml")
     If IO.File.Exists(xmlName) Then
       txtOut.Text = String.Empty
-      ' This replaces all current generator settings with the loaded ones.
+      ' This replaces all current generator settings with the loaded ones, and releases their font.
+      If genInfo.FntInfo.Font IsNot Nothing Then genInfo.FntInfo.Font.Dispose()
       genInfo = GenericXMLSerializer.LoadFromXML(Of GeneratorInfo)(xmlName, Nothing)
       ' The font is rebuilt from the stored name, size and style, in the same pixel unit that
       ' UpdateFont uses.
@@ -355,7 +368,7 @@ Public Partial Class MainForm
     ByVal e As System.EventArgs) Handles cmdParseInternally.Click
     If PictureBoxPreview.Image Is Nothing Then MsgBox(My.Resources.BitmapIsNothing, MsgBoxStyle.Critical) : Exit Sub
     txtOut.Text = String.Empty
-    Call parser.ParseBitmapAsync(DirectCast(PictureBoxPreview.Image, Bitmap), genInfo, _
+    thr = parser.ParseBitmapAsync(DirectCast(PictureBoxPreview.Image, Bitmap), genInfo, _
                           AddressOf GenerateIECCompleted)
   End Sub
 
@@ -401,6 +414,7 @@ Public Partial Class MainForm
       genInfo1 = GenericXMLSerializer.LoadFromXML(Of GeneratorInfo)(xmlFn1, Nothing)
     Else
       MsgBox(String.Format(My.Resources.MissingXMLFile, xmlFn1), MsgBoxStyle.Critical)
+      bmp1.Dispose() : bmp2.Dispose()
       Exit Sub
     End If
 
@@ -408,11 +422,15 @@ Public Partial Class MainForm
       genInfo2 = GenericXMLSerializer.LoadFromXML(Of GeneratorInfo)(xmlFn2, Nothing)
     Else
       MsgBox(String.Format(My.Resources.MissingXMLFile, xmlFn2), MsgBoxStyle.Critical)
+      bmp1.Dispose() : bmp2.Dispose()
       Exit Sub
     End If
 
     Dim fList1 As FrameCollection = BitmapSplitter.Split(bmp1, genInfo1)
     Dim fList2 As FrameCollection = BitmapSplitter.Split(bmp2, genInfo2)
+    bmp1.Dispose() : bmp2.Dispose()
+    ' Split has already shown why a bitmap could not be cut.
+    If fList1 Is Nothing OrElse fList2 Is Nothing Then Exit Sub
 
     FrameList1.Items.Clear()
     For i As Integer = 0 To fList1._genInfo.SelectedSubsets.Count - 1

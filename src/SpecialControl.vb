@@ -9,6 +9,8 @@ Public Class FontComboBox
 	End Sub
 
 	Private Sub FontComboBox_DrawItem(ByVal sender As System.Object, ByVal e As DrawItemEventArgs) Handles Me.DrawItem
+		' With no item selected the edit portion is drawn with index -1, and there is no name to show.
+		If e.Index < 0 Then Exit Sub
 		Dim FontName As String = Items(e.Index).ToString
 		Dim TestFont As FontFamily = New FontFamily(FontName)
 		Dim ItemFont As Font

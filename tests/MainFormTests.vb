@@ -40,7 +40,7 @@ Public Class MainFormTests
     End Function
 
     ''' <summary>Brings the button's tab to the front and clicks it.</summary>
-    Private Sub Click(name As String)
+    Private Sub Click(name As String, Optional settles As Boolean = True)
         Dim button = Find(Of Button)(name)
         Dim page As Control = button.Parent
         While Not TypeOf page Is TabPage
@@ -48,7 +48,7 @@ Public Class MainFormTests
         End While
         DirectCast(page.Parent, TabControl).SelectedTab = DirectCast(page, TabPage)
         button.PerformClick()
-        Settle()
+        If settles Then Settle()
     End Sub
 
     ''' <summary>Clicks the button and answers its file dialog with a file of this folder.</summary>
@@ -105,6 +105,21 @@ Public Class MainFormTests
             Assert.Equal(chosen, DirectCast(again.Controls.Find("comboFontName", True)(0), ComboBox).SelectedIndex)
             again.Close()
         End Using
+
+        ' After fonts were removed, the saved index can lie past the end of the list: none is chosen.
+        Dim settings = DirectCast(GetType(MainForm).Assembly.GetType("IECFontDesigner.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        settings("FontName") = combo.Items.Count
+        Dim errors As New List(Of Exception)
+        Dim onError As Threading.ThreadExceptionEventHandler = Sub(o, e) errors.Add(e.Exception)
+        AddHandler Application.ThreadException, onError
+        Using again As New MainForm
+            again.Show()
+            Settle()
+            RemoveHandler Application.ThreadException, onError
+            Assert.Empty(errors)
+            Assert.Equal(-1, DirectCast(again.Controls.Find("comboFontName", True)(0), ComboBox).SelectedIndex)
+            again.Close()
+        End Using
     End Sub
 
     <Fact>
@@ -158,6 +173,22 @@ Public Class MainFormTests
 
         ClickAndAnswer("cmdOpenFile", Function(offered) "saved.bmp")
         Assert.Equal(generated, IecText())
+    End Sub
+
+    <Fact>
+    Public Sub ChangingAFontOptionStopsTheParseStillRunning()
+        ChooseFont("DejaVu Sans Mono")
+        Dim preview = Find(Of ScrollablePictureBox)("PictureBoxPreview")
+        Click("cmdSelectAll")
+        Pump(Function() preview.Image IsNot Nothing)
+        Click("cmdParseInternally", False)
+        Find(Of CheckBox)("chkBold").Checked = True
+        Pump(Function() preview.Image IsNot Nothing)
+        Settle()
+
+        ' No error box from the parse of the disposed preview, and no text from it.
+        Assert.Equal({_form}, Application.OpenForms.Cast(Of Form)())
+        Assert.Equal("", Find(Of TextBox)("txtOut").Text)
     End Sub
 
     <Fact>

@@ -68,6 +68,34 @@ Public Class RuleTests
         Assert.Equal(wB, values(18 + 2 * wA + 1))
         Assert.Equal(18 + 2 * wA + 1 + 2 * wB + 1, values.Count)
         Assert.Equal(values.Count - 1, JobTests.ArrayBound(iec))
+
+        ' A glyph wider than the cell is cut to it, and the offset of the next one counts the cut
+        ' width, whether the subset's ranges or all its cells are drawn.
+        gi.CellSize.Width = wA - 1
+        For Each unmanaged In {False, True}
+            gi.DrawUnmanagedChars = unmanaged
+            values = JobTests.Bytes(JobTests.Parse(JobTests.Render(gi), gi))
+            Assert.Equal(wA - 1, values(18))
+            Assert.Equal(2 * (wA - 1) + 1, values(17))
+            Assert.Equal(Math.Min(wB, wA - 1), values(18 + values(17)))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AParseAbortedWhileReadingPixelsEndsWithoutAMessage()
+        Dim gi = JobTests.Settings("DejaVu Sans Mono", False, False)
+        For Each s As UnicodeSubset In gi.FntInfo.Subsets
+            gi.SelectedSubsets.Add(s)
+        Next
+        Dim bmp = JobTests.Render(gi)
+        ' Aborts land anywhere in the parse; most of it is spent reading pixels.
+        For delay = 5 To 75 Step 10
+            Dim parse = New BitmapParser().ParseBitmapAsync(bmp, gi, Nothing)
+            Threading.Thread.Sleep(delay)
+            parse.Abort()
+            Assert.True(parse.Join(3000))
+        Next
+        Assert.Empty(Application.OpenForms)
     End Sub
 
     <Fact>
@@ -110,6 +138,26 @@ Public Class RuleTests
     <Fact>
     Public Sub SettingsOfAMissingFileLoadAsNothing()
         Assert.Null(GenericXMLSerializer.LoadFromXML(Of GeneratorInfo)(Path.Combine(Path.GetTempPath(), "iecfd_none.xml"), Nothing))
+    End Sub
+
+    Private Class DrawnFontList
+        Inherits FontComboBox
+        Public Sub Draw(g As Graphics, index As Integer)
+            OnDrawItem(New DrawItemEventArgs(g, Font, New Rectangle(0, 0, 100, 20), index, DrawItemState.None))
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub FontListDrawsEachNameAndNothingForNoItem()
+        Using list As New DrawnFontList, bmp As New Bitmap(100, 20)
+            list.Items.Add("DejaVu Sans")
+            Using g = Graphics.FromImage(bmp)
+                list.Draw(g, -1)
+                Assert.Equal(0, bmp.GetPixel(5, 10).ToArgb())
+                list.Draw(g, 0)
+            End Using
+            Assert.Contains(True, Enumerable.Range(0, 100 * 20).Select(Function(i) bmp.GetPixel(i Mod 100, i \ 100).ToArgb() = SystemColors.WindowText.ToArgb()))
+        End Using
     End Sub
 
     Private Class DraggedBox
