@@ -85,7 +85,7 @@ Public Class FontInfo
 
     ''' <summary>
     ''' Intersects each Unicode block with the font's glyph ranges in one forward sweep.
-    ''' prRangeIndex is never reset between blocks, so both lists must be in ascending order. Blocks
+    ''' rangeIndex is never reset between blocks, so both lists must be in ascending order. Blocks
     ''' with no overlap are left out. Example: block 32–127 with glyph ranges 32–126 and 160–255
     ''' yields 32–126 (count 95), and 160–255 waits for a later block.
     ''' </summary>
@@ -98,64 +98,64 @@ Public Class FontInfo
 
         Dim glyphSet = UnicodeSubset.GetGlyphsetForFont(f)
 
-        Dim prRangeIndex = 0
+        Dim rangeIndex = 0
         Dim result As New SubsetCollection
         Dim r As Range
         Dim newsubset As UnicodeSubset
 
-        Dim temp As UnicodeSubset
+        Dim block As UnicodeSubset
 
-        For Each temp In unicodeSubsetsCollection
+        For Each block In unicodeSubsetsCollection
 
             newsubset = New UnicodeSubset()
-            newsubset.Description = temp.Description
-            newsubset.HighestCell = temp.HighestCell
-            newsubset.LowestCell = temp.LowestCell
+            newsubset.Description = block.Description
+            newsubset.HighestCell = block.HighestCell
+            newsubset.LowestCell = block.LowestCell
 
-            While prRangeIndex < glyphSet.ranges.Length
+            While rangeIndex < glyphSet.ranges.Length
 
-                If glyphSet.ranges(prRangeIndex).low <= temp.LowestCell Then
-                    If glyphSet.ranges(prRangeIndex).high <= temp.HighestCell Then
+                If glyphSet.ranges(rangeIndex).low <= block.LowestCell Then
+                    If glyphSet.ranges(rangeIndex).high <= block.HighestCell Then
                         ' The range ends before this block, so it is skipped.
-                        If glyphSet.ranges(prRangeIndex).high < temp.LowestCell Then
-                            prRangeIndex += 1
+                        If glyphSet.ranges(rangeIndex).high < block.LowestCell Then
+                            rangeIndex += 1
                             Continue While
                         End If
 
-                        r.high = glyphSet.ranges(prRangeIndex).high
-                        r.low = temp.LowestCell
+                        r.high = glyphSet.ranges(rangeIndex).high
+                        r.low = block.LowestCell
                         ' Bounds are inclusive, so count is high - low + 1.
                         r.count = r.high - r.low + 1
                         newsubset.CharSet.Add(r)
 
-                        prRangeIndex += 1
+                        rangeIndex += 1
                         Continue While
                     Else
                         ' The range covers the whole block. The index is not advanced because the
                         ' same range may reach into the next block.
-                        r.high = temp.HighestCell
-                        r.low = temp.LowestCell
+                        r.high = block.HighestCell
+                        r.low = block.LowestCell
                         r.count = r.high - r.low + 1
                         newsubset.CharSet.Add(r)
                         Exit While
                     End If
                 Else
-                    If glyphSet.ranges(prRangeIndex).high <= temp.HighestCell Then
+                    If glyphSet.ranges(rangeIndex).high <= block.HighestCell Then
                         ' The range lies wholly inside the block and is taken as is.
-                        r = glyphSet.ranges(prRangeIndex)
+                        r = glyphSet.ranges(rangeIndex)
                         newsubset.CharSet.Add(r)
-                        prRangeIndex += 1
+                        rangeIndex += 1
                     Else
-                        If glyphSet.ranges(prRangeIndex).high >= temp.LowestCell Then
+                        If glyphSet.ranges(rangeIndex).high >= block.LowestCell Then
                             ' A range starting after the block's last cell is left for the next
                             ' block.
-                            If glyphSet.ranges(prRangeIndex).low > temp.HighestCell Then
+                            If glyphSet.ranges(rangeIndex).low > block.HighestCell Then
                                 Exit While
                             End If
                             ' The range starts inside the block and runs past it. Only the inside
                             ' part is kept, and the index stays for the next block.
-                            r.high = temp.HighestCell
-                            r.low = glyphSet.ranges(prRangeIndex).low
+                            r.high = block.HighestCell
+                            r.low = glyphSet.ranges(rangeIndex).low
                             r.count = r.high - r.low + 1
                             newsubset.CharSet.Add(r)
                             Exit While

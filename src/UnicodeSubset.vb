@@ -59,7 +59,7 @@ Public Class UnicodeSubset
 
     ' Gets a list of the glyphs supported by the font
     Public Shared Function GetGlyphsetForFont(ByVal font As Font) As Glyphset
-        Dim totalCytes As UInt32
+        Dim totalBytes As UInt32
         Dim glyphsetBuffer As Byte()
 
         ' A screen device context from the null window handle; the font must be selected into
@@ -80,10 +80,10 @@ Public Class UnicodeSubset
         glyphsetPointer = Marshal.AllocHGlobal(CInt(cbBufferSize))
 
         ' Retrieve all of the ranges supported by this font
-        totalCytes = GetFontUnicodeRanges(hdc, glyphsetPointer)
+        totalBytes = GetFontUnicodeRanges(hdc, glyphsetPointer)
         ' The buffer is sized from the second call's result, the number of bytes actually
         ' written.
-        ReDim glyphsetBuffer(0 To CInt(totalCytes) - 1)
+        ReDim glyphsetBuffer(0 To CInt(totalBytes) - 1)
         Marshal.Copy(glyphsetPointer, glyphsetBuffer, 0, glyphsetBuffer.Length)
 
         ' hFont is deselected first because a GDI object should not be deleted while still
