@@ -36,7 +36,7 @@ Public Class BitmapParser
     ''' pointing at the same character.
     ''' </summary>
     Private Sub ParseBitmap(Optional prefix As String = "")
-        Dim BLoffset As Point
+        Dim cellOffset As Point
         Dim sb As StringBuilder
         Dim i, j, k As Integer
         _outText = Nothing
@@ -83,17 +83,17 @@ Public Class BitmapParser
 
                 For i = 0 To .SelectedSubsets.Count - 1
                     If .DrawUnmanagedChars Then
-                        ParseSubset(sb, BLoffset, .SelectedSubsets(i).LowestCell, .SelectedSubsets(i).HighestCell, _genInfo.Proportional)
+                        ParseSubset(sb, cellOffset, .SelectedSubsets(i).LowestCell, .SelectedSubsets(i).HighestCell, _genInfo.Proportional)
                     Else
                         For j = 0 To .SelectedSubsets(i).CharSet.Count - 1
-                            ParseSubset(sb, BLoffset, .SelectedSubsets(i).CharSet(j).low, .SelectedSubsets(i).CharSet(j).high, _genInfo.Proportional)
+                            ParseSubset(sb, cellOffset, .SelectedSubsets(i).CharSet(j).low, .SelectedSubsets(i).CharSet(j).high, _genInfo.Proportional)
                         Next
                     End If
 
                     ' Each subset starts at column 0 of a new cell row, the same as the
                     ' renderer. Wrapping inside a subset is handled in ParseSubset.
-                    BLoffset.X = 0
-                    BLoffset.Y += .CellSize.Height
+                    cellOffset.X = 0
+                    cellOffset.Y += .CellSize.Height
                 Next
 
                 ' A structured text initializer list must end with ';' instead of a trailing
@@ -268,8 +268,7 @@ Public Class BitmapParser
     Private Function GetPixelBlockValue(x As Integer, y As Integer) As Integer
 
         'Restituisce il valore del blocco rappresentato dai 8 pixel di cui x,y rappresenta le coordinate per l'angolo in alto a sinistra
-        Dim temp As Integer = IsPixelOn(x, y, 0) * 1 + IsPixelOn(x, y, 1) * 2 + IsPixelOn(x, y, 2) * 4 + IsPixelOn(x, y, 3) * 8 + IsPixelOn(x, y, 4) * 16 + IsPixelOn(x, y, 5) * 32 + IsPixelOn(x, y, 6) * 64 + IsPixelOn(x, y, 7) * 128
-        Return temp
+        Return IsPixelOn(x, y, 0) * 1 + IsPixelOn(x, y, 1) * 2 + IsPixelOn(x, y, 2) * 4 + IsPixelOn(x, y, 3) * 8 + IsPixelOn(x, y, 4) * 16 + IsPixelOn(x, y, 5) * 32 + IsPixelOn(x, y, 6) * 64 + IsPixelOn(x, y, 7) * 128
 
 
     End Function
@@ -278,7 +277,7 @@ Public Class BitmapParser
         Try
             ' Only an exact match counts as on. Any other colour, including the renderer's
             ' coloured backgrounds, reads as 0.
-            If _bmp.GetPixel(x, y + yOffset).ToArgb() = -16777216 Then   'è un pixel nero
+            If _bmp.GetPixel(x, y + yOffset).ToArgb() = Color.Black.ToArgb() Then   'è un pixel nero
                 Return 1
             Else
                 Return 0
@@ -330,7 +329,7 @@ Public Class BitmapParser
         ' character count high byte first (2), bands per cell (1), then one two-byte code per
         ' character, high byte first. That totals 6 + 2 × charCount elements.
         Dim charCount As Integer
-        Dim temp As Integer
+        Dim subsetIndex As Integer
         Dim j, k As Integer
         With _genInfo
 
@@ -354,9 +353,9 @@ Public Class BitmapParser
             sb.AppendLine()
             sb.AppendLine()
             sb.AppendLine("Subsets: ")
-            For temp = 0 To .SelectedSubsets.Count - 1
+            For subsetIndex = 0 To .SelectedSubsets.Count - 1
 
-                sb.AppendFormat("" & vbTab & "- {0} ", .SelectedSubsets(temp).Description)
+                sb.AppendFormat(vbTab & "- {0} ", .SelectedSubsets(subsetIndex).Description)
                 sb.AppendLine()
 
             Next
@@ -369,9 +368,9 @@ Public Class BitmapParser
             If Not .Proportional Then
                 Dim offset As Integer 'dimensione campo variabile
                 If .EmbeddedMap Then
-                    offset = CInt(4)  'se è presente la tabella degli offset occorrono ulteriori 4 byte
+                    offset = 4  'se è presente la tabella degli offset occorrono ulteriori 4 byte
                 Else
-                    offset = CInt(0)
+                    offset = 0
                 End If
                 ' In fixed mode the size is known up front. It is 6 header bytes plus, for
                 ' each character, 2 code bytes, 4 offset bytes when the map is embedded, and
@@ -392,19 +391,19 @@ Public Class BitmapParser
             ' Format flag: 16#FD is proportional with map, 16#FF proportional only, 16#FE map
             ' only, 16#00 neither.
             If .Proportional And .EmbeddedMap Then
-                sb.AppendLine("" & vbTab & "16#FD,")
+                sb.AppendLine(vbTab & "16#FD,")
             ElseIf .Proportional Then
-                sb.AppendLine("" & vbTab & "16#FF,")
+                sb.AppendLine(vbTab & "16#FF,")
             ElseIf .EmbeddedMap Then
-                sb.AppendLine("" & vbTab & "16#FE,")
+                sb.AppendLine(vbTab & "16#FE,")
             Else
-                sb.AppendLine("" & vbTab & "16#00,")
+                sb.AppendLine(vbTab & "16#00,")
             End If
 
             _IECArrayElemCounter += 1
 
             'riga 3: dimensione del carattere nominale e dimensione massima
-            sb.AppendFormat("" & vbTab & "16#{0:X2}, 16#{1:X2},", .NominalCharWidth, .CellSize.Height)
+            sb.AppendFormat(vbTab & "16#{0:X2}, 16#{1:X2},", .NominalCharWidth, .CellSize.Height)
             ' Both values above must fit in one USINT (0–255). {0:X2} only sets a minimum of
             ' two digits and does not truncate.
             sb.AppendLine()
@@ -412,40 +411,40 @@ Public Class BitmapParser
             _IECArrayElemCounter += 2
 
             'riga 4: numero di caratteri inclusi nel font
-            Dim temp4 As Byte()
-            temp4 = BitConverter.GetBytes(charCount)
+            Dim countBytes As Byte()
+            countBytes = BitConverter.GetBytes(charCount)
             ' BitConverter is little-endian on Windows, so index 1 is the high byte. Only the
             ' low 16 bits of the count are written. Example: 300 characters give 16#01, 16#2C.
-            sb.AppendFormat("" & vbTab & "16#{0:X2}, 16#{1:X2},", temp4(1), temp4(0))
+            sb.AppendFormat(vbTab & "16#{0:X2}, 16#{1:X2},", countBytes(1), countBytes(0))
             sb.AppendLine()
 
             _IECArrayElemCounter += 2
 
             'riga 5: divisore della dimensione dei singoli simboli/8
-            sb.AppendFormat("" & vbTab & "16#{0:X2},", CInt(.CellSize.Height / 8.0))
+            sb.AppendFormat(vbTab & "16#{0:X2},", CInt(.CellSize.Height / 8.0))
             sb.AppendLine()
             _IECArrayElemCounter += 1
 
             ' Codes are listed in the glyph data's range order, two bytes each with the high
             ' byte first. Example: 'A' (65) gives 16#00, 16#41.
-            For temp = 0 To .SelectedSubsets.Count - 1
+            For subsetIndex = 0 To .SelectedSubsets.Count - 1
                 If .DrawUnmanagedChars Then
-                    Dim temp2 As Byte()
+                    Dim codeBytes As Byte()
 
-                    For j = .SelectedSubsets(temp).LowestCell To .SelectedSubsets(temp).HighestCell
-                        temp2 = BitConverter.GetBytes(j)
-                        sb.AppendFormat("" & vbTab & "16#{0:X2} , 16#{1:X2}, (* {2} *)", temp2(1), temp2(0), ChrW(j))
+                    For j = .SelectedSubsets(subsetIndex).LowestCell To .SelectedSubsets(subsetIndex).HighestCell
+                        codeBytes = BitConverter.GetBytes(j)
+                        sb.AppendFormat(vbTab & "16#{0:X2} , 16#{1:X2}, (* {2} *)", codeBytes(1), codeBytes(0), ChrW(j))
                         sb.AppendLine()
                         _IECArrayElemCounter += 2
                     Next j
                 Else
 
-                    For j = 0 To .SelectedSubsets(temp).CharSet.Count - 1
-                        Dim temp2 As Byte()
+                    For j = 0 To .SelectedSubsets(subsetIndex).CharSet.Count - 1
+                        Dim codeBytes As Byte()
 
-                        For k = .SelectedSubsets(temp).CharSet(j).low To .SelectedSubsets(temp).CharSet(j).high
-                            temp2 = BitConverter.GetBytes(k)
-                            sb.AppendFormat("" & vbTab & "16#{0:X2} , 16#{1:X2}, (* {2} *)", temp2(1), temp2(0), ChrW(k))
+                        For k = .SelectedSubsets(subsetIndex).CharSet(j).low To .SelectedSubsets(subsetIndex).CharSet(j).high
+                            codeBytes = BitConverter.GetBytes(k)
+                            sb.AppendFormat(vbTab & "16#{0:X2} , 16#{1:X2}, (* {2} *)", codeBytes(1), codeBytes(0), ChrW(k))
                             sb.AppendLine()
                             _IECArrayElemCounter += 2
                         Next k
@@ -454,7 +453,7 @@ Public Class BitmapParser
 
                 End If
 
-            Next temp
+            Next subsetIndex
             sb.AppendLine()
 
         End With
@@ -467,24 +466,24 @@ Public Class BitmapParser
         ' plus 1 width byte in proportional mode. Example: proportional 16-pixel cells with
         ' widths 5 then 7 give offsets 0, 11, 26.
         Dim measure As New CCharMeasure(_genInfo.FntInfo.Font) 'oggetto per la misurazione delle dimensioni dei caratteri nell'anteprima del font
-        Dim temp3() As Byte
+        Dim offsetBytes() As Byte
         Dim currentCharIndex As Integer = 0
         Dim currentCharWidth As Integer = 0
         Dim currentCharHeight As Integer = 0
         'genera l'array
-        Dim temp As Integer
+        Dim subsetIndex As Integer
         Dim j, k As Integer
 
         With _genInfo
-            For temp = 0 To .SelectedSubsets.Count - 1
+            For subsetIndex = 0 To .SelectedSubsets.Count - 1
 
                 If .DrawUnmanagedChars Then
-                    For j = .SelectedSubsets(temp).LowestCell To .SelectedSubsets(temp).HighestCell
+                    For j = .SelectedSubsets(subsetIndex).LowestCell To .SelectedSubsets(subsetIndex).HighestCell
 
 
                         'scrive i 4 byte di intestazione della tabella
-                        temp3 = BitConverter.GetBytes(currentCharIndex)
-                        sb.AppendFormat("" & vbTab & "16#{0:X2}, 16#{1:X2}, 16#{2:X2}, 16#{3:X2}, (* {4} *) ", temp3(3), temp3(2), temp3(1), temp3(0), ChrW(j))
+                        offsetBytes = BitConverter.GetBytes(currentCharIndex)
+                        sb.AppendFormat(vbTab & "16#{0:X2}, 16#{1:X2}, 16#{2:X2}, 16#{3:X2}, (* {4} *) ", offsetBytes(3), offsetBytes(2), offsetBytes(1), offsetBytes(0), ChrW(j))
                         sb.AppendLine()
                         _IECArrayElemCounter += 4
 
@@ -509,13 +508,13 @@ Public Class BitmapParser
 
                 Else
 
-                    For j = 0 To .SelectedSubsets(temp).CharSet.Count - 1
-                        For k = .SelectedSubsets(temp).CharSet(j).low To .SelectedSubsets(temp).CharSet(j).high
+                    For j = 0 To .SelectedSubsets(subsetIndex).CharSet.Count - 1
+                        For k = .SelectedSubsets(subsetIndex).CharSet(j).low To .SelectedSubsets(subsetIndex).CharSet(j).high
 
 
                             'scrive i 4 byte di intestazione della tabella
-                            temp3 = BitConverter.GetBytes(currentCharIndex)
-                            sb.AppendFormat("" & vbTab & "16#{0:X2}, 16#{1:X2}, 16#{2:X2}, 16#{3:X2}, (* {4} *) ", temp3(3), temp3(2), temp3(1), temp3(0), ChrW(k))
+                            offsetBytes = BitConverter.GetBytes(currentCharIndex)
+                            sb.AppendFormat(vbTab & "16#{0:X2}, 16#{1:X2}, 16#{2:X2}, 16#{3:X2}, (* {4} *) ", offsetBytes(3), offsetBytes(2), offsetBytes(1), offsetBytes(0), ChrW(k))
                             sb.AppendLine()
                             _IECArrayElemCounter += 4
 
@@ -536,7 +535,7 @@ Public Class BitmapParser
                     Next j
                 End If
 
-            Next temp
+            Next subsetIndex
 
             sb.AppendLine()
         End With
