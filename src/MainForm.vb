@@ -19,8 +19,6 @@ Public Partial Class MainForm
   Private Const DrawingSquareTestProp As Integer = 10
 
   Private Sub Form_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-    Dim s As String = Application.ProductName
-
     ' Settings from a previous version are copied once, and the flag stops the copy from repeating
     ' on later starts.
     If My.Settings.UpgradeRequired Then
@@ -208,13 +206,13 @@ Public Partial Class MainForm
   End Function
 
   Private Sub UpdateFont(ByVal reloadUnicodeSubsets As Boolean)
-      Dim reference As String = String.Empty
+      Dim familyName As String = String.Empty
       Dim fnt As Font
-      reference = comboFontName.SelectedItem
-      If String.IsNullOrEmpty(reference) Then Exit Sub
+      familyName = comboFontName.SelectedItem
+      If String.IsNullOrEmpty(familyName) Then Exit Sub
 
       Dim style As FontStyle
-      Using fam As New FontFamily(reference)
+      Using fam As New FontFamily(familyName)
           If fam.IsStyleAvailable(FontStyle.Regular) Then
               style = FontStyle.Regular
               chkItalic.Enabled = True
@@ -232,7 +230,7 @@ Public Partial Class MainForm
       If chkItalic.Checked Then style = style Or FontStyle.Italic
       If chkUnderline.Checked Then style = style Or FontStyle.Underline
       ' Pixel units make fontSize a height in pixels, not in points.
-      fnt = New Font(reference, CType(fontSize.Value, Single), style, GraphicsUnit.Pixel)
+      fnt = New Font(familyName, CType(fontSize.Value, Single), style, GraphicsUnit.Pixel)
 
       ' genInfo owns the font, so the old one is disposed before it is replaced, once a render or
       ' parse that still uses it has stopped.
@@ -263,18 +261,18 @@ Public Partial Class MainForm
   ''' </summary>
   Private Function CheckIfProportional(ByVal fnt As Font)
     Dim measure As New CCharMeasure(genInfo.FntInfo.Font)
-    Dim currentWidth As Integer = measure.GetCharSize("i").Width
-    Dim oldWidth As Integer = measure.GetCharSize("w").Width
-    Return (oldWidth <> currentWidth)
+    Dim iWidth As Integer = measure.GetCharSize("i").Width
+    Dim wWidth As Integer = measure.GetCharSize("w").Width
+    Return (wWidth <> iWidth)
   End Function
 
   Private Function GetLargestChar() As Integer
     Dim measure As New CCharMeasure(genInfo.FntInfo.Font)
     GetLargestChar = 0
     Dim currentWidth As Integer
-    For Each psn As UnicodeSubset In genInfo.SelectedSubsets
-      For i As Integer = 0 To psn.CharSet.Count - 1
-        With psn.CharSet.Item(i)
+    For Each subset As UnicodeSubset In genInfo.SelectedSubsets
+      For i As Integer = 0 To subset.CharSet.Count - 1
+        With subset.CharSet.Item(i)
           ' The range bounds are inclusive, so every code point from low to high is measured, and
           ' the cost grows with the size of the selected ranges.
           For j As Integer = .low To .high
@@ -402,7 +400,6 @@ Public Partial Class MainForm
 
   Private Sub cmdSplit_Click(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles cmdSplit.Click
-    Dim splitter As New BitmapSplitter
     Dim bmp1 As New Bitmap(txtBitmapFile1.Text)
     Dim bmp2 As New Bitmap(txtBitmapFile2.Text)
     Dim xmlFn1 As String = Path.ChangeExtension(txtBitmapFile1.Text, "xml")
