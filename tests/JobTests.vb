@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Imports IECFontDesigner
 
 ''' <summary>
-''' The preview (job 3) and the IEC text from it (job 5), through the program's own classes in the
+''' The preview and the IEC text from it, through the program's own classes in the
 ''' order MainForm joins them.
 ''' </summary>
 Public Class JobTests
