@@ -236,7 +236,7 @@ Public Partial Class MainForm
       ' parse that still uses it has stopped.
       With genInfo.FntInfo
           If Not .Font Is Nothing Then
-              If thr IsNot Nothing AndAlso thr.IsAlive Then thr.Abort() : thr.Join()
+              StopWorker()
               .Font.Dispose()
               .Font = Nothing
           End If
@@ -285,12 +285,20 @@ Public Partial Class MainForm
 
   End Function
 
+  ''' <summary>
+  ''' Aborts the render or parse in thr, also one still waiting for the UI thread, and waits for it
+  ''' to end, so that the font and image it uses can be released.
+  ''' </summary>
+  Private Sub StopWorker()
+    If thr IsNot Nothing AndAlso thr.IsAlive Then thr.Abort() : thr.Join()
+  End Sub
+
   Private Sub GenerateBitmap()
     ' Renders and parses share thr, so starting here aborts any unfinished parse as well as an
     ' earlier render, and waits for it to end before the image that a parse reads is disposed. A
     ' render still waiting for the UI thread to take its bitmap is aborted too, or it would clear
     ' the callback of the render started here.
-    If thr IsNot Nothing AndAlso thr.IsAlive Then thr.Abort() : thr.Join()
+    StopWorker()
 
     ' The previous preview is disposed before the new render starts. The image stays Nothing until
     ' the completion callback sets the new bitmap.
@@ -340,7 +348,7 @@ Public Partial Class MainForm
     If filename = "" Then Exit Sub
     ' The previous image is released once no render or parse uses it. A copy of the file is shown,
     ' so that the file itself is not held open.
-    If thr IsNot Nothing AndAlso thr.IsAlive Then thr.Abort() : thr.Join()
+    StopWorker()
     If PictureBoxPreview.Image IsNot Nothing Then PictureBoxPreview.Image.Dispose()
     Using fileBmp As New Bitmap(filename)
       PictureBoxPreview.Image = New Bitmap(fileBmp)
