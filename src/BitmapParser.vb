@@ -179,13 +179,7 @@ Public Class BitmapParser
             'e riposiziono l'offset
             If proportionalflag Then
                 With _genInfo
-                    charWidth = measure.GetCharSize(ChrW(i)).Width
-
-                    ' A measured width larger than the cell is cut to the cell, because the
-                    ' bitmap only holds CellSize.Width columns per character.
-                    If charWidth > _genInfo.CellSize.Width Then
-                        charWidth = _genInfo.CellSize.Width
-                    End If
+                    charWidth = CellCharWidth(measure, ChrW(i))
 
 
                     sb.AppendFormat("(* Larghezza carattere = {0}px *)", charWidth)
@@ -215,6 +209,14 @@ Public Class BitmapParser
         Next i
 
     End Sub
+
+    ''' <summary>
+    ''' A measured width larger than the cell is cut to the cell, because the bitmap only holds
+    ''' CellSize.Width columns per character. The glyph data and the offset table both use it.
+    ''' </summary>
+    Private Function CellCharWidth(measure As CCharMeasure, c As Char) As Integer
+        Return Math.Min(measure.GetCharSize(c).Width, _genInfo.CellSize.Width)
+    End Function
 
     ''' <summary>
     ''' Writes the cell as horizontal bands 8 pixels tall: one byte per column, bands from top
@@ -488,9 +490,8 @@ Public Class BitmapParser
                         _IECArrayElemCounter += 4
 
                         'ricava la larghezza del carattere
-                        ' Wider glyphs are cut to the cell, as in ParseSubset.
                         If .Proportional Then
-                            currentCharWidth = Math.Min(measure.GetCharSize(ChrW(j)).Width, .CellSize.Width)
+                            currentCharWidth = CellCharWidth(measure, ChrW(j))
                         Else
                             currentCharWidth = .NominalCharWidth
                         End If
@@ -520,7 +521,7 @@ Public Class BitmapParser
 
                             'ricava la larghezza del carattere
                             If .Proportional Then
-                                currentCharWidth = Math.Min(measure.GetCharSize(ChrW(k)).Width, .CellSize.Width)
+                                currentCharWidth = CellCharWidth(measure, ChrW(k))
                             Else
                                 currentCharWidth = .NominalCharWidth
                             End If
